@@ -1,0 +1,94 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class DebugForm
+  Inherits System.Windows.Forms.Form
+
+  'Form overrides dispose to clean up the component list.
+  <System.Diagnostics.DebuggerNonUserCode()> _
+  Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+    If disposing AndAlso components IsNot Nothing Then
+      components.Dispose()
+    End If
+    MyBase.Dispose(disposing)
+  End Sub
+
+  'Required by the Windows Form Designer
+  Private components As System.ComponentModel.IContainer
+
+  'NOTE: The following procedure is required by the Windows Form Designer
+  'It can be modified using the Windows Form Designer.  
+  'Do not modify it using the code editor.
+  <System.Diagnostics.DebuggerStepThrough()> _
+  Private Sub InitializeComponent()
+    Me.Label1 = New System.Windows.Forms.Label
+    Me.Label2 = New System.Windows.Forms.Label
+    Me.Label3 = New System.Windows.Forms.Label
+    Me.Label4 = New System.Windows.Forms.Label
+    Me.TextBox1 = New System.Windows.Forms.TextBox
+    Me.SuspendLayout()
+    '
+    'Label1
+    '
+    Me.Label1.AutoSize = True
+    Me.Label1.Location = New System.Drawing.Point(26, 193)
+    Me.Label1.Name = "Label1"
+    Me.Label1.Size = New System.Drawing.Size(39, 13)
+    Me.Label1.TabIndex = 0
+    Me.Label1.Text = "Label1"
+    '
+    'Label2
+    '
+    Me.Label2.AutoSize = True
+    Me.Label2.Location = New System.Drawing.Point(26, 206)
+    Me.Label2.Name = "Label2"
+    Me.Label2.Size = New System.Drawing.Size(39, 13)
+    Me.Label2.TabIndex = 1
+    Me.Label2.Text = "Label2"
+    '
+    'Label3
+    '
+    Me.Label3.AutoSize = True
+    Me.Label3.Location = New System.Drawing.Point(26, 219)
+    Me.Label3.Name = "Label3"
+    Me.Label3.Size = New System.Drawing.Size(39, 13)
+    Me.Label3.TabIndex = 2
+    Me.Label3.Text = "Label3"
+    '
+    'Label4
+    '
+    Me.Label4.AutoSize = True
+    Me.Label4.Location = New System.Drawing.Point(26, 232)
+    Me.Label4.Name = "Label4"
+    Me.Label4.Size = New System.Drawing.Size(39, 13)
+    Me.Label4.TabIndex = 3
+    Me.Label4.Text = "Label4"
+    '
+    'TextBox1
+    '
+    Me.TextBox1.Location = New System.Drawing.Point(29, 42)
+    Me.TextBox1.Multiline = True
+    Me.TextBox1.Name = "TextBox1"
+    Me.TextBox1.Size = New System.Drawing.Size(241, 20)
+    Me.TextBox1.TabIndex = 4
+    '
+    'DebugForm
+    '
+    Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+    Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+    Me.ClientSize = New System.Drawing.Size(292, 266)
+    Me.Controls.Add(Me.TextBox1)
+    Me.Controls.Add(Me.Label4)
+    Me.Controls.Add(Me.Label3)
+    Me.Controls.Add(Me.Label2)
+    Me.Controls.Add(Me.Label1)
+    Me.Name = "DebugForm"
+    Me.Text = "DebugForm"
+    Me.ResumeLayout(False)
+    Me.PerformLayout()
+
+  End Sub
+  Friend WithEvents Label1 As System.Windows.Forms.Label
+  Friend WithEvents Label2 As System.Windows.Forms.Label
+  Friend WithEvents Label3 As System.Windows.Forms.Label
+  Friend WithEvents Label4 As System.Windows.Forms.Label
+  Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+End Class

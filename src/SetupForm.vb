@@ -1,0 +1,68 @@
+Public Class SetupForm
+
+    Private Sub TextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSQLPwdBox.TextChanged
+        ApplyButton.Visible = True
+    End Sub
+
+    Private Sub SetupForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        txtCDRTargetBox.Text = MainForm.qqConfigCDRTarget
+        txtCDRDBBox.Text = MainForm.qqConfigCDRDatabase
+        txtSQLUnameBox.Text = MainForm.qqConfigCDRSqlUname
+        txtSQLPwdBox.Text = MainForm.qqConfigCDRSqlPassword
+        txtSqlConnTimeout.Text = CStr(MainForm.qqConfigCDRSqlTimeout)
+        txtqqLicenseKey.Text = MainForm.qqLicenseKey
+        ' Only a value equal to a list item gets selected; otherwise nothing is selected and Apply
+        ' saves empty text.
+        comboGMTOffset.SelectedItem = MainForm.qqConfigGMTOffset
+    End Sub
+
+    Private Sub CancelCloseButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelCloseButton.Click
+        Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Apply then stays hidden until the server, database, login or password box changes.
+    ''' </summary>
+    Private Sub ApplyButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
+        ' Values apply at once, so closing afterwards undoes nothing.
+        CancelCloseButton.Text = "Close"
+        ApplyButton.Visible = False
+        MainForm.qqConfigCDRTarget = txtCDRTargetBox.Text
+        MainForm.qqConfigCDRDatabase = txtCDRDBBox.Text
+        MainForm.qqConfigCDRSqlUname = txtSQLUnameBox.Text
+        MainForm.qqConfigCDRSqlPassword = txtSQLPwdBox.Text
+        ' CInt throws on empty or non-numeric text, after the four values above are already on
+        ' MainForm and before anything is saved.
+        MainForm.qqConfigCDRSqlTimeout = CInt(txtSqlConnTimeout.Text)
+        MainForm.qqLicenseKey = txtqqLicenseKey.Text
+        MainForm.qqConfigGMTOffset = comboGMTOffset.Text
+
+        ' Saved from MainForm's fields, so the stored settings match the main window.
+        My.Settings.Item("CDRTarget") = MainForm.qqConfigCDRTarget
+        My.Settings.Item("CDRDatabase") = MainForm.qqConfigCDRDatabase
+        My.Settings.Item("SqlUname") = MainForm.qqConfigCDRSqlUname
+        My.Settings.Item("SqlPassword") = MainForm.qqConfigCDRSqlPassword
+        My.Settings.Item("SqlConnTimeout") = MainForm.qqConfigCDRSqlTimeout
+        My.Settings.Item("GMTOffset") = MainForm.qqConfigGMTOffset
+        My.Settings.Item("LicenseKey") = MainForm.qqLicenseKey
+        My.Settings.Save()
+        MainForm.Refresh()
+    End Sub
+
+    Private Sub txtCDRTargetBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCDRTargetBox.TextChanged
+        ApplyButton.Visible = True
+    End Sub
+
+
+    Private Sub txtCDRDBBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCDRDBBox.TextChanged
+        ApplyButton.Visible = True
+    End Sub
+
+    Private Sub txtSQLUnameBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSQLUnameBox.TextChanged
+        ApplyButton.Visible = True
+    End Sub
+
+    Private Sub comboGMTOffset_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comboGMTOffset.SelectedIndexChanged
+
+    End Sub
+End Class
