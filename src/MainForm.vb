@@ -32,7 +32,7 @@ Public Class MainForm
         qqConfigCDRDatabase = My.Settings("CDRDatabase")
         qqConfigCDRSqlUname = My.Settings("SqlUname")
         qqConfigCDRSqlPassword = My.Settings("SqlPassword")
-        qqConfigCDRSqlTimeout = My.Settings("SQLConnTimeout")
+        qqConfigCDRSqlTimeout = My.Settings("SqlConnTimeout")
         qqConfigGMTOffset = My.Settings("GMTOffset")
         qqLicenseKey = My.Settings("LicenseKey")
 
