@@ -51,6 +51,7 @@ Partial Class MainForm
         '
         'GridCDR
         '
+        Me.GridCDR.AllowUserToAddRows = False
         Me.GridCDR.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.GridCDR.ClipboardCopyMode = System.Windows.Forms.DataGridViewClipboardCopyMode.Disable
         Me.GridCDR.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize

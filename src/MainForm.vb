@@ -240,9 +240,9 @@ Public Class MainForm
             DT = New DataTable
             ' Fill opens the connection itself if it is closed, and closes it again afterwards.
             adpCDR.Fill(DT)
-            GridCDR.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
             GridCDR.ReadOnly = True
             GridCDR.DataSource = DT
+            GridCDR.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
             ToolStripProgressBar1.Value = 75
             MsgBox("SQL Query Complete", MsgBoxStyle.Information, "qqCDR")
             ToolStripProgressBar1.Value = 100

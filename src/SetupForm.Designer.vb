@@ -167,7 +167,7 @@ Partial Class SetupForm
         '
         Me.comboGMTOffset.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.comboGMTOffset.FormattingEnabled = True
-        Me.comboGMTOffset.Items.AddRange(New Object() {"(GMT-12:00) International Date Line West", "(GMT-11:00)", "(GMT-10:00)", "(GMT-09:00)", "(GMT-08:00)", "(GMT-07:00)", "(GMT-06:00)", "(GMT-05:00)", "(GMT-04:00)", "(GMT-03:00", "(GMT-02:00)", "(GMT-01:00)", "(GMT) Greenwich Mean Time", "(GMT+01:00)", "(GMT+02:00)", "(GMT+03:00)", "(GMT+04:00)", "(GMT+05:00)", "(GMT+06:00)", "(GMT+07:00)", "(GMT+08:00)", "(GMT+09:00)", "(GMT+10:00)", "(GMT+11:00)", "(GMT+12:00)", "(GMT+13:00)"})
+        Me.comboGMTOffset.Items.AddRange(New Object() {"(GMT-12:00) International Date Line West", "(GMT-11:00)", "(GMT-10:00)", "(GMT-09:00)", "(GMT-08:00)", "(GMT-07:00)", "(GMT-06:00)", "(GMT-05:00)", "(GMT-04:00)", "(GMT-03:00)", "(GMT-02:00)", "(GMT-01:00)", "(GMT) Greenwich Mean Time", "(GMT+01:00)", "(GMT+02:00)", "(GMT+03:00)", "(GMT+04:00)", "(GMT+05:00)", "(GMT+06:00)", "(GMT+07:00)", "(GMT+08:00)", "(GMT+09:00)", "(GMT+10:00)", "(GMT+11:00)", "(GMT+12:00)", "(GMT+13:00)"})
         Me.comboGMTOffset.Location = New System.Drawing.Point(28, 240)
         Me.comboGMTOffset.Name = "comboGMTOffset"
         Me.comboGMTOffset.Size = New System.Drawing.Size(200, 21)
