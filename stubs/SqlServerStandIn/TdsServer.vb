@@ -322,7 +322,7 @@ Public Class TdsServer
                     End Using
                 End Using
             End SyncLock
-        Catch ex As Exception When TypeOf ex Is SqliteException OrElse TypeOf ex Is FormatException
+        Catch ex As Exception
             WriteError(w, 16, 102, ex.Message.Replace(vbCrLf, " ").Replace(vbLf, " "))
             WriteDone(w, If(isRpc, &HFE, &HFD), &H2, 0, 0)
             Return
