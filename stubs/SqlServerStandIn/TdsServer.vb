@@ -60,15 +60,13 @@ Public Class TdsServer
                     Dim message As Byte() = ReadMessage(stream, type)
                     If message Is Nothing Then Exit Do
                     Dim reply As New MemoryStream
+                    Dim loggedIn As Boolean = True
                     Dim w As New BinaryWriter(reply, Encoding.Unicode)
                     Select Case type
                         Case PacketPreLogin
                             WritePreLogin(w)
                         Case PacketLogin7
-                            Dim loggedIn As Boolean = Login(message, w)
-                            Send(stream, reply.ToArray())
-                            If Not loggedIn Then Exit Do
-                            Continue Do
+                            loggedIn = Login(message, w)
                         Case PacketSqlBatch
                             Run(w, Encoding.Unicode.GetString(message, HeadersLength(message), message.Length - HeadersLength(message)), _
                                 New Dictionary(Of String, Object), False)
@@ -77,10 +75,10 @@ Public Class TdsServer
                         Case PacketAttention
                             WriteDone(w, &HFD, &H20, 0, 0)
                         Case Else
-                            WriteError(w, 16, 0, "The stand-in does not handle TDS packets of type " & type & ".")
-                            WriteDone(w, &HFD, &H2, 0, 0)
+                            WriteError(w, &HFD, 16, 0, "The stand-in does not handle TDS packets of type " & type & ".")
                     End Select
                     Send(stream, reply.ToArray())
+                    If Not loggedIn Then Exit Do
                 Loop
             Catch ex As IOException
                 ' The client went away.
@@ -170,13 +168,11 @@ Public Class TdsServer
         If loginDatabase = "" Then loginDatabase = database
 
         If Not String.Equals(loginUser, user, StringComparison.OrdinalIgnoreCase) OrElse loginPassword <> password Then
-            WriteError(w, 14, 18456, "Login failed for user '" & loginUser & "'.")
-            WriteDone(w, &HFD, &H2, 0, 0)
+            WriteError(w, &HFD, 14, 18456, "Login failed for user '" & loginUser & "'.")
             Return False
         End If
         If Not String.Equals(loginDatabase, database, StringComparison.OrdinalIgnoreCase) Then
-            WriteError(w, 11, 4060, "Cannot open database """ & loginDatabase & """ requested by the login. The login failed.")
-            WriteDone(w, &HFD, &H2, 0, 0)
+            WriteError(w, &HFD, 11, 4060, "Cannot open database """ & loginDatabase & """ requested by the login. The login failed.")
             Return False
         End If
 
@@ -209,7 +205,8 @@ Public Class TdsServer
         w.Write(Encoding.Unicode.GetBytes(text))
     End Sub
 
-    Private Sub WriteError(ByVal w As BinaryWriter, ByVal severity As Byte, ByVal number As Integer, ByVal text As String)
+    ' An ERROR token, then the DONE token (of a batch or of a procedure) marked as failed.
+    Private Sub WriteError(ByVal w As BinaryWriter, ByVal doneToken As Byte, ByVal severity As Byte, ByVal number As Integer, ByVal text As String)
         Dim server As String = "stand-in"
         w.Write(CByte(&HAA))
         w.Write(CUShort(4 + 1 + 1 + 2 + text.Length * 2 + 1 + server.Length * 2 + 1 + 4))
@@ -221,6 +218,7 @@ Public Class TdsServer
         WriteBVarChar(w, server)
         WriteBVarChar(w, "")
         w.Write(1)
+        WriteDone(w, doneToken, &H2, 0, 0)
     End Sub
 
     Private Sub WriteDone(ByVal w As BinaryWriter, ByVal token As Byte, ByVal status As Integer, ByVal command As Integer, ByVal count As Long)
@@ -255,13 +253,11 @@ Public Class TdsServer
                 values.Add(New KeyValuePair(Of String, Object)(name, ReadValue(r)))
             End While
         Catch ex As NotSupportedException
-            WriteError(w, 16, 8009, ex.Message)
-            WriteDone(w, &HFE, &H2, 0, 0)
+            WriteError(w, &HFE, 16, 8009, ex.Message)
             Return
         End Try
         If Not isExecuteSql OrElse values.Count < 1 Then
-            WriteError(w, 16, 2812, "The stand-in runs only sp_executesql.")
-            WriteDone(w, &HFE, &H2, 0, 0)
+            WriteError(w, &HFE, 16, 2812, "The stand-in runs only sp_executesql.")
             Return
         End If
 
@@ -323,8 +319,7 @@ Public Class TdsServer
                 End Using
             End SyncLock
         Catch ex As Exception
-            WriteError(w, 16, 102, ex.Message.Replace(vbCrLf, " ").Replace(vbLf, " "))
-            WriteDone(w, If(isRpc, &HFE, &HFD), &H2, 0, 0)
+            WriteError(w, If(isRpc, &HFE, &HFD), 16, 102, ex.Message.Replace(vbCrLf, " ").Replace(vbLf, " "))
             Return
         End Try
 
