@@ -58,7 +58,7 @@ Public Class ExportForm
   End Sub
 
   Private Sub SaveHTMLFile(ByVal strFileName As String, ByVal dt As DataTable)
-    Dim swWriter As StreamWriter
+    Dim swWriter As StreamWriter = Nothing
     Dim i As Integer
     Dim j As Integer
     Dim sOut As String = "<HTML><HEAD><TITLE></TITLE></HEAD><BODY>" & vbNewLine & "<TABLE border=1>" & vbNewLine & "<TR>" & vbNewLine
@@ -93,6 +93,7 @@ Public Class ExportForm
     Catch ex As Exception
       MessageBox.Show("Error occured while writing to the file." & ex.ToString)
     Finally
+      If swWriter IsNot Nothing Then swWriter.Close()
       FileClose(1)
     End Try
 
@@ -101,7 +102,7 @@ Public Class ExportForm
 
   'Save Data to CSV File
   Private Sub SaveCSVFile(ByVal strFileName As String, ByVal dt As DataTable)
-    Dim swWriter As StreamWriter
+    Dim swWriter As StreamWriter = Nothing
     Dim i As Integer
     Dim j As Integer
     Dim sOut As String = ""
@@ -110,7 +111,7 @@ Public Class ExportForm
 
       ' Write Column Names
       For i = 0 To dt.Columns.Count - 1
-        sOut &= dt.Columns(i).ColumnName & ","
+        sOut &= CsvField(dt.Columns(i).ColumnName) & ","
       Next
 
       swWriter.WriteLine(sOut)
@@ -119,8 +120,8 @@ Public Class ExportForm
       ' Write Table Rows
       For j = 0 To dt.Rows.Count - 1
         For i = 0 To dt.Columns.Count - 1
-          ' Values are written unquoted and every line ends in a trailing comma.
-          sOut = sOut & dt.Rows(j).Item(i) & ","  'Writes each row as a comma delimited line 
+          ' Every line ends in a trailing comma.
+          sOut = sOut & CsvField(dt.Rows(j).Item(i) & "") & ","  'Writes each row as a comma delimited line 
         Next
         swWriter.WriteLine(sOut)
         sOut = ""
@@ -132,12 +133,21 @@ Public Class ExportForm
     Catch ex As Exception
       MessageBox.Show("Error occured while writing to the file. " & vbNewLine & vbTab & ex.Message, "qqCDR", MessageBoxButtons.OK, MessageBoxIcon.Error)
     Finally
+      If swWriter IsNot Nothing Then swWriter.Close()
       FileClose()
     End Try
 
     ' Runs after success or error, so the form closes either way.
     Me.Close()  'Close this form when done writing the file
   End Sub
+
+  ' A value holding a comma, a quote or a line break goes in quotes, with its quotes doubled.
+  Private Function CsvField(ByVal value As String) As String
+    If value.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
+      Return """" & value.Replace("""", """""") & """"
+    End If
+    Return value
+  End Function
 
 
   Private Sub HTMLorCSVComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HTMLorCSVComboBox.SelectedIndexChanged

@@ -170,7 +170,7 @@ Public Class MainForm
                 & "from dbo.CallDetailRecord (nolock) where " & CallType & " in (@SearchString) and " _
                 & "dateadd(s,(dateTimeOrigination +" & GMTSeconds & "),cast('1/1/1970' as datetime)) >= @StartDate and " _
                 & "dateadd(s,(dateTimeOrigination +" & GMTSeconds & "),cast('1/1/1970' as datetime)) < dateadd(d,1,@EndDate)" _
-                & "order by date,time"
+                & "order by dateTimeOrigination"
 
             ElseIf sMatchType = "Partial" Then
                 SQLString = "select globalCallID_callID as GlobalCallID, " _
@@ -185,7 +185,7 @@ Public Class MainForm
                 & "from dbo.CallDetailRecord (nolock) where " & CallType & " like ('%' + @SearchString + '%') and " _
                 & "dateadd(s,(dateTimeOrigination +" & GMTSeconds & "),cast('1/1/1970' as datetime)) >= @StartDate and " _
                 & "dateadd(s,(dateTimeOrigination +" & GMTSeconds & "),cast('1/1/1970' as datetime)) < dateadd(d,1,@EndDate) " _
-                & "order by date,time"
+                & "order by dateTimeOrigination"
             End If
 
         ElseIf bIsLicensed = False Then
@@ -203,7 +203,7 @@ Public Class MainForm
                   & "from dbo.CallDetailRecord (nolock) where " & CallType & " in (@SearchString) and " _
                   & "dateadd(s,(dateTimeOrigination +" & GMTSeconds & "),cast('1/1/1970' as datetime)) >= @StartDate and " _
                   & "dateadd(s,(dateTimeOrigination +" & GMTSeconds & "),cast('1/1/1970' as datetime)) < dateadd(d,1,@EndDate) " _
-                  & "order by date,time"
+                  & "order by dateTimeOrigination"
 
             ElseIf sMatchType = "Partial" Then
                 SQLString = "select top 5 globalCallID_callID as GlobalCallID, " _
@@ -216,7 +216,7 @@ Public Class MainForm
                 & "from dbo.CallDetailRecord (nolock) where " & CallType & " like ('%' + @SearchString + '%') and " _
                 & "dateadd(s,(dateTimeOrigination +" & GMTSeconds & "),cast('1/1/1970' as datetime)) >= @StartDate and " _
                 & "dateadd(s,(dateTimeOrigination +" & GMTSeconds & "),cast('1/1/1970' as datetime)) < dateadd(d,1,@EndDate) " _
-                & "order by date,time"
+                & "order by dateTimeOrigination"
             End If
 
             ' This message shows on every unlicensed query, before the query runs.
@@ -226,7 +226,9 @@ Public Class MainForm
 
         Try
             ToolStripProgressBar1.Value = 25
-            Me.conCDR = New SqlClient.SqlConnection("server=" & qqConfigCDRTarget & ";uid=" & qqConfigCDRSqlUname & ";pwd=" & qqConfigCDRSqlPassword & ";database=" & qqConfigCDRDatabase & ";Connect Timeout=" & qqConfigCDRSqlTimeout)
+            Me.conCDR = New SqlClient.SqlConnection(New SqlClient.SqlConnectionStringBuilder With {.DataSource = qqConfigCDRTarget, _
+                .UserID = qqConfigCDRSqlUname, .Password = qqConfigCDRSqlPassword, .InitialCatalog = qqConfigCDRDatabase, _
+                .ConnectTimeout = qqConfigCDRSqlTimeout}.ConnectionString)
             Dim cmdCDR As SqlClient.SqlCommand = New SqlClient.SqlCommand(SQLString, conCDR)
             ' One setting serves as both the connect timeout and the command timeout, in seconds.
             cmdCDR.CommandTimeout = qqConfigCDRSqlTimeout

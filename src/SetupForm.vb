@@ -1,6 +1,6 @@
 Public Class SetupForm
 
-    Private Sub TextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSQLPwdBox.TextChanged
+    Private Sub TextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSQLPwdBox.TextChanged, txtSqlConnTimeout.TextChanged, txtqqLicenseKey.TextChanged
         ApplyButton.Visible = True
     End Sub
 
@@ -21,9 +21,15 @@ Public Class SetupForm
     End Sub
 
     ''' <summary>
-    ''' Apply then stays hidden until the server, database, login or password box changes.
+    ''' Apply then stays hidden until a box or the GMT offset changes. A timeout that is not a whole
+    ''' number of seconds is refused before anything changes.
     ''' </summary>
     Private Sub ApplyButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
+        Dim iTimeout As Integer
+        If Not Integer.TryParse(txtSqlConnTimeout.Text, iTimeout) Then
+            MsgBox("SQL Connection Timeout must be a whole number of seconds")
+            Exit Sub
+        End If
         ' Values apply at once, so closing afterwards undoes nothing.
         CancelCloseButton.Text = "Close"
         ApplyButton.Visible = False
@@ -31,9 +37,7 @@ Public Class SetupForm
         MainForm.qqConfigCDRDatabase = txtCDRDBBox.Text
         MainForm.qqConfigCDRSqlUname = txtSQLUnameBox.Text
         MainForm.qqConfigCDRSqlPassword = txtSQLPwdBox.Text
-        ' CInt throws on empty or non-numeric text, after the four values above are already on
-        ' MainForm and before anything is saved.
-        MainForm.qqConfigCDRSqlTimeout = CInt(txtSqlConnTimeout.Text)
+        MainForm.qqConfigCDRSqlTimeout = iTimeout
         MainForm.qqLicenseKey = txtqqLicenseKey.Text
         MainForm.qqConfigGMTOffset = comboGMTOffset.Text
 
@@ -63,6 +67,6 @@ Public Class SetupForm
     End Sub
 
     Private Sub comboGMTOffset_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comboGMTOffset.SelectedIndexChanged
-
+        ApplyButton.Visible = True
     End Sub
 End Class

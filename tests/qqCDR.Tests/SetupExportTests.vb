@@ -15,6 +15,10 @@ Public Class SetupExportTests
         Assert.Equal("(GMT) Greenwich Mean Time", setup.comboGMTOffset.SelectedItem)
 
         setup.txtCDRDBBox.Text = "Archive"
+        setup.txtSqlConnTimeout.Text = ""
+        Assert.Equal({"SQL Connection Timeout must be a whole number of seconds"}, Answer(AddressOf setup.ApplyButton.PerformClick))
+        Assert.Equal("CDR", form.qqConfigCDRDatabase)
+        Assert.True(setup.ApplyButton.Visible)
         setup.txtSqlConnTimeout.Text = "7"
         setup.comboGMTOffset.SelectedItem = "(GMT-03:00)"
         Assert.True(setup.ApplyButton.Visible)
@@ -60,12 +64,14 @@ Public Class SetupExportTests
         bIsLicensed = True
         Query("Calling Party", "Exact", "5550122", day.AddDays(-4), day)
         Dim dt As DataTable = Gui.Main().DT
-        dt.Rows(0)("Caller") = "<5550122 & co>"
+        dt.Rows(0)("Caller") = "<5550122 & ""co"", ltd>"
+        Dim first As Object() = dt.Rows(0).ItemArray
+        first(1) = """<5550122 & """"co"""", ltd>"""
         Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
 
         Assert.Equal({"CSV written to file"}, Export("CSV", Path.Combine(folder, "calls.csv")))
         Assert.Equal({"GlobalCallID,Caller,Date,Time,DivertedToNumber,CalledNumber,Duration,", _
-                      String.Join(",", dt.Rows(0).ItemArray) & ",", _
+                      String.Join(",", first) & ",", _
                       String.Join(",", dt.Rows(1).ItemArray) & ","}, _
                      File.ReadAllLines(Path.Combine(folder, "calls.csv")))
         Assert.Empty(Application.OpenForms.OfType(Of ExportForm)())
@@ -74,7 +80,7 @@ Public Class SetupExportTests
         Dim html As String = File.ReadAllText(Path.Combine(folder, "calls.html"))
         Assert.StartsWith("<HTML><HEAD><TITLE></TITLE></HEAD><BODY>", html)
         Assert.Contains("<TD><b>GlobalCallID</b></TD>", html)
-        Assert.Contains("<TD>&lt;5550122 &amp; co&gt;</TD>", html)
+        Assert.Contains("<TD>&lt;5550122 &amp; &quot;co&quot;, ltd&gt;</TD>", html)
         Assert.Contains("<TD>0 minutes 5 seconds</TD>", html)
         Assert.Empty(Application.OpenForms.OfType(Of ExportForm)())
     End Sub
