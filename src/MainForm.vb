@@ -134,9 +134,9 @@ Public Class MainForm
         End If
 
         ' Get parameters
-        sStartDate = DateTime.Parse(StartDateCalendar.SelectionStart)
+        sStartDate = StartDateCalendar.SelectionStart
         ' Both calendars allow a single day, so SelectionStart is the chosen day.
-        sEndDate = DateTime.Parse(EndDateCalendar.SelectionStart)
+        sEndDate = EndDateCalendar.SelectionStart
         sSearchString = txtNumberLookup.Text
         sMatchType = txtCallMatchingType.SelectedItem
         CallType = ""
