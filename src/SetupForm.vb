@@ -1,6 +1,6 @@
 Public Class SetupForm
 
-    Private Sub TextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSQLPwdBox.TextChanged, txtSqlConnTimeout.TextChanged, txtqqLicenseKey.TextChanged
+    Private Sub txtSQLPwdBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSQLPwdBox.TextChanged, txtSqlConnTimeout.TextChanged, txtqqLicenseKey.TextChanged
         ApplyButton.Visible = True
     End Sub
 
