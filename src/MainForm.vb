@@ -279,7 +279,7 @@ Public Class MainForm
         SetupForm.Show()
     End Sub
 
-    Private Sub ExportToCSVToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToCSVToolStripMenuItem.Click
+    Private Sub ExportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToolStripMenuItem.Click
         ExportForm.Show()
     End Sub
 

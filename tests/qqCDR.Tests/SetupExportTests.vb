@@ -51,7 +51,7 @@ Public Class SetupExportTests
     End Sub
 
     Private Function Export(ByVal format As String, ByVal file As String) As List(Of String)
-        Gui.Main().ExportToCSVToolStripMenuItem.PerformClick()
+        Gui.Main().ExportToolStripMenuItem.PerformClick()
         Dim exporter As ExportForm = Opened(Of ExportForm)()
         exporter.HTMLorCSVComboBox.SelectedItem = format
         exporter.txtExportFile.Text = file
@@ -96,7 +96,7 @@ Public Class SetupExportTests
         Opened(Of ExportForm)().Close()
 
         Gui.Main().DT = Nothing
-        Gui.Main().ExportToCSVToolStripMenuItem.PerformClick()
+        Gui.Main().ExportToolStripMenuItem.PerformClick()
         Assert.False(Opened(Of ExportForm)().ExportButton.Enabled)
         Opened(Of ExportForm)().Close()
     End Sub
